@@ -86,6 +86,7 @@ Public Class ProductUpdate
             ' before the first row was reached.
             AddError(errorList, row, -1, ex.Message)
         End Try
+        Return errorList
 
     End Function
 
